@@ -16,8 +16,10 @@ Partial Public Class SettingForm
     Private Declare Auto Function SendMessage _
         Lib "user32" (ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As IntPtr
 
+    ' The window name is passed as Nothing, which Mono cannot marshal as Declare's by-reference
+    ' string, so it goes by value.
     Private Declare Auto Function FindWindow _
-        Lib "user32" (ByVal lpClassName As String, ByVal lpWindowName As String) As IntPtr
+        Lib "user32" (ByVal lpClassName As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPTStr)> ByVal lpWindowName As String) As IntPtr
 
     Private Const WM_HOTKEY = &H312
     Private Const MOD_ALT = &H1
@@ -172,7 +174,7 @@ Partial Public Class SettingForm
         groupHotKey.Enabled = True
         lblCommandDescription.Text = commandListView.Items(indices.Item(0)).Text
         Try
-            hotKeyInput.Hotkey = TemporaryCommand.Values.Item(indices.Item(0)).HotKey
+            hotKeyInput.Hotkey = TemporaryCommand.Item(commandListView.Items(indices.Item(0)).Tag).HotKey
         Catch ex As Exception
             hotKeyInput.Hotkey = Keys.None
         End Try
@@ -188,7 +190,7 @@ Partial Public Class SettingForm
         ' must be unique.
         If Not (hotKeyInput.Hotkey = Keys.None) Then
             For index As Integer = 0 To TemporaryCommand.Count - 1
-                If (TemporaryCommand.Values.Item(index).HotKey = hotKeyInput.Hotkey) AndAlso indices.Item(0) <> index Then
+                If (TemporaryCommand.Values.Item(index).HotKey = hotKeyInput.Hotkey) AndAlso TemporaryCommand.Keys.Item(index) <> commandListView.Items(indices.Item(0)).Tag Then
                     MessageBox.Show(My.Resources.MessageDuplicateHotKey, My.Resources.ApplicationTitle, _
                                     MessageBoxButtons.OK, MessageBoxIcon.Exclamation) : Return
                 End If
