@@ -1,4 +1,3 @@
-Imports System.Collections
 Imports System.IO
 Imports System.Reflection
 Imports System.Threading
@@ -25,9 +24,6 @@ Module Program
         Directory.CreateDirectory(Folder)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Folder)
         Environment.SetEnvironmentVariable("NPEAR_ZOOM_LOG", EngineLog)
-        Dim thread As New Thread(AddressOf UiThread) With {.IsBackground = True}
-        thread.SetApartmentState(ApartmentState.STA)
-        thread.Start()
     End Sub
 
     Public Function SettingFile() As String
@@ -45,40 +41,36 @@ Module Program
     End Function
 
     ''' <summary>
-    ''' Writes the settings file (none when Nothing), starts a SettingForm with Initialize and hands
-    ''' it to the test; afterwards unregisters its hotkeys, as the dialog does, and disposes it.
+    ''' Writes the settings file (none when Nothing), starts the zoom engine stand-in if asked,
+    ''' starts a SettingForm with Initialize on a UI thread of its own and hands it to the test;
+    ''' afterwards unregisters its hotkeys, as the dialog does, disposes it and ends the engine.
     ''' </summary>
-    Public Sub Run(ByVal settings As String, ByVal test As Action(Of SettingForm))
+    Public Sub Run(ByVal settings As String, ByVal test As Action(Of SettingForm), Optional ByVal withEngine As Boolean = False)
         Dim failure As Exception = Nothing
-        Dim done As New ManualResetEvent(False)
-        Tests.Add(Sub()
-                      Messages.Clear()
-                      File.Delete(EngineLog)
-                      If settings Is Nothing Then File.Delete(SettingFile) Else File.WriteAllText(SettingFile, settings)
-                      Dim form As New SettingForm
-                      Try
-                          form.Initialize()
-                          test(form)
-                      Catch ex As Exception
-                          failure = ex
-                      Finally
-                          If Not form.IsDisposed Then Click(form, "mnuItemSetting") : form.Dispose()
-                          done.Set()
-                      End Try
-                  End Sub)
-        done.WaitOne()
+        Dim ui As New Thread(Sub()
+                                     Dim closer As New Windows.Forms.Timer With {.Interval = 50, .Enabled = True}
+                                     AddHandler closer.Tick, AddressOf CloseMessageBoxes
+                                     Messages.Clear()
+                                     File.Delete(EngineLog)
+                                     If settings Is Nothing Then File.Delete(SettingFile) Else File.WriteAllText(SettingFile, settings)
+                                     Dim engine As Process = If(withEngine, Process.Start(Path.Combine(Output, "CyvelioNPearZoom.exe")), Nothing)
+                                     Dim form As New SettingForm
+                                     Try
+                                         If withEngine Then Thread.Sleep(300)
+                                         form.Initialize()
+                                         test(form)
+                                     Catch ex As Exception
+                                         failure = ex
+                                     Finally
+                                         If Not form.IsDisposed Then Click(form, "mnuItemSetting") : form.Dispose()
+                                         If engine IsNot Nothing AndAlso Not engine.HasExited Then engine.Kill()
+                                         closer.Dispose()
+                                     End Try
+                                 End Sub)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        ui.Join()
         If failure IsNot Nothing Then Throw New TargetInvocationException(failure.Message, failure)
-    End Sub
-
-    ''' <summary>The one UI thread that runs every test, as the program has one.</summary>
-    Private ReadOnly Tests As New Concurrent.BlockingCollection(Of Action)
-
-    Private Sub UiThread()
-        Dim closer As New Windows.Forms.Timer With {.Interval = 50, .Enabled = True}
-        AddHandler closer.Tick, AddressOf CloseMessageBoxes
-        For Each test As Action In Tests.GetConsumingEnumerable()
-            test()
-        Next
     End Sub
 
     Private Sub CloseMessageBoxes(ByVal sender As Object, ByVal e As EventArgs)
@@ -132,6 +124,12 @@ Module Program
         Pump(400)
     End Sub
 
+    ''' <summary>Clicks into the control and presses the keys there.</summary>
+    Public Sub PressIn(ByVal control As Control, ByVal keys As String)
+        Dim centre As Drawing.Point = control.PointToScreen(New Drawing.Point(control.Width \ 2, control.Height \ 2))
+        Press("mousemove", centre.X, centre.Y, "click", "1", "key", keys)
+    End Sub
+
     ''' <summary>True when some window holds the combination (MOD_* flags and virtual-key code).</summary>
     Public Function Held(ByVal modifiers As Integer, ByVal vk As Keys) As Boolean
         If RegisterHotKey(New IntPtr(1), -1, modifiers, vk) = 0 Then Return True
@@ -139,15 +137,9 @@ Module Program
         Return False
     End Function
 
-    ''' <summary>Starts the zoom engine stand-in as a running engine; Dispose ends it.</summary>
-    Public Function StartEngine() As Process
-        Dim engine As Process = Process.Start(Path.Combine(Output, "CyvelioNPearZoom.exe"))
-        Thread.Sleep(300)
-        Return engine
-    End Function
-
     ''' <summary>What the engine stand-in received: "param1 param2" for each message.</summary>
     Public Function Received() As List(Of String)
+        Thread.Sleep(300)
         If Not File.Exists(EngineLog) Then Return New List(Of String)
         Return File.ReadAllLines(EngineLog).Where(Function(l) l.StartsWith("message")).Select(Function(l) String.Join(" ", l.Split(" "c).Skip(2))).ToList()
     End Function
