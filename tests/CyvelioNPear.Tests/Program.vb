@@ -11,7 +11,7 @@ Imports Cyvelio.NPear
 ''' in a temporary folder. Message boxes are closed by a timer and their texts kept in Messages.
 ''' </summary>
 Module Program
-    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "npear-tests-" & Process.GetCurrentProcess().Id)
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "npear-tests")
     Public ReadOnly EngineLog As String = Path.Combine(Folder, "engine.log")
     Public Messages As New List(Of String)
     ''' <summary>The build output, where the program and the engine stand-in lie (the tests' own assembly is a shadow copy).</summary>
@@ -21,6 +21,7 @@ Module Program
     Private Declare Function UnregisterHotKey Lib "user32" (ByVal hWnd As IntPtr, ByVal id As Integer) As Integer
 
     Sub New()
+        If Directory.Exists(Folder) Then Directory.Delete(Folder, True)
         Directory.CreateDirectory(Folder)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Folder)
         Environment.SetEnvironmentVariable("NPEAR_ZOOM_LOG", EngineLog)
