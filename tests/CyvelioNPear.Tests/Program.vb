@@ -128,7 +128,8 @@ Module Program
     ''' <summary>Clicks into the control and presses the keys there.</summary>
     Public Sub PressIn(ByVal control As Control, ByVal keys As String)
         Dim centre As Drawing.Point = control.PointToScreen(New Drawing.Point(control.Width \ 2, control.Height \ 2))
-        Press("mousemove", centre.X, centre.Y, "click", "1", "key", keys)
+        ' Pressing the modifiers alone first clears any that Mono took as held from an earlier press.
+        Press("mousemove", centre.X, centre.Y, "click", "1", "key", "alt", "ctrl", "shift", keys)
     End Sub
 
     ''' <summary>True when some window holds the combination (MOD_* flags and virtual-key code).</summary>
