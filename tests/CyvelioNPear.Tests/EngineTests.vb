@@ -9,11 +9,11 @@ Public Class EngineTests
     <Fact>
     Public Sub MenuZoomItemsReachTheRunningEngine()
         Run(Setting(0, False), Sub(form)
-                                   For Each item As String In {"ZoomIn", "ZoomOut", "X10", "X8", "X6", "X5", "X4", "X3", "X2", "X15", "X1"}
-                                       Click(form, "mnuItem" & item)
-                                   Next
-                                   Assert.Equal({"1 100", "2 100", "3 1000", "3 800", "3 600", "3 500", "3 400", "3 300", "3 200", "3 150", "3 100"}, Received())
-                               End Sub, withEngine:=True)
+            For Each item As String In {"ZoomIn", "ZoomOut", "X10", "X8", "X6", "X5", "X4", "X3", "X2", "X15", "X1"}
+                Click(form, "mnuItem" & item)
+            Next
+            Assert.Equal({"1 100", "2 100", "3 1000", "3 800", "3 600", "3 500", "3 400", "3 300", "3 200", "3 150", "3 100"}, Received())
+        End Sub, withEngine:=True)
     End Sub
 
     ' Job 8: Presentation is enabled by a SwitchZoom hotkey; the selected mode carries the icon and
@@ -21,39 +21,39 @@ Public Class EngineTests
     <Fact>
     Public Sub ModeItemsSelectTheModeAndTellTheEngine()
         Run(Setting(0, False, 403, Keys.F8), Sub(form)
-                                                 Dim presentation As ToolStripMenuItem = Member(Of ToolStripMenuItem)(form, "mnuItemPresentationMode")
-                                                 Assert.True(presentation.Enabled)
-                                                 Click(form, "mnuItemPresentationMode")
-                                                 Assert.NotNull(presentation.Image)
-                                                 Assert.Null(Member(Of ToolStripMenuItem)(form, "mnuItemNormalMode").Image)
-                                                 Click(form, "mnuItemNormalMode")
-                                                 Assert.Null(presentation.Image)
-                                                 Assert.Equal({"5 1", "5 0"}, Received())
-                                             End Sub, withEngine:=True)
+            Dim presentation As ToolStripMenuItem = Member(Of ToolStripMenuItem)(form, "mnuItemPresentationMode")
+            Assert.True(presentation.Enabled)
+            Click(form, "mnuItemPresentationMode")
+            Assert.NotNull(presentation.Image)
+            Assert.Null(Member(Of ToolStripMenuItem)(form, "mnuItemNormalMode").Image)
+            Click(form, "mnuItemNormalMode")
+            Assert.Null(presentation.Image)
+            Assert.Equal({"5 1", "5 0"}, Received())
+        End Sub, withEngine:=True)
     End Sub
 
     ' Without a SwitchZoom hotkey Presentation is disabled; with no engine running the mode starts none.
     <Fact>
     Public Sub NoSwitchZoomHotkeyNoPresentationAndNoEngineStarted()
         Run(Setting(1, False), Sub(form)
-                                   Assert.False(Member(Of ToolStripMenuItem)(form, "mnuItemPresentationMode").Enabled)
-                                   Click(form, "mnuItemNormalMode")
-                                   Assert.NotNull(Member(Of ToolStripMenuItem)(form, "mnuItemNormalMode").Image)
-                                   Assert.False(File.Exists(EngineLog))
-                               End Sub)
+            Assert.False(Member(Of ToolStripMenuItem)(form, "mnuItemPresentationMode").Enabled)
+            Click(form, "mnuItemNormalMode")
+            Assert.NotNull(Member(Of ToolStripMenuItem)(form, "mnuItemNormalMode").Image)
+            Assert.False(File.Exists(EngineLog))
+        End Sub)
     End Sub
 
     ' Job 9: Exit saves the settings, removes the tray icon and ends the running engine.
     <Fact>
     Public Sub ExitSavesRemovesTheIconAndEndsTheEngine()
         Run(Setting(0, False, 203, Keys.F12), Sub(form)
-                                                  File.Delete(SettingFile)
-                                                  Dim tray As NotifyIcon = Member(Of NotifyIcon)(form, "niSmoozoom")
-                                                  Click(form, "mnuItemExit")
-                                                  Assert.False(tray.Visible)
-                                                  Assert.Equal(CInt(Keys.F12).ToString, XDocument.Load(SettingFile).Descendants("command").First(Function(c) c.Element("id").Value = "203").Element("hotkey").Value)
-                                                  Assert.Equal({"9 0"}, Received())
-                                              End Sub, withEngine:=True)
+            File.Delete(SettingFile)
+            Dim tray As NotifyIcon = Member(Of NotifyIcon)(form, "niSmoozoom")
+            Click(form, "mnuItemExit")
+            Assert.False(tray.Visible)
+            Assert.Equal(CInt(Keys.F12).ToString, XDocument.Load(SettingFile).Descendants("command").First(Function(c) c.Element("id").Value = "203").Element("hotkey").Value)
+            Assert.Equal({"9 0"}, Received())
+        End Sub, withEngine:=True)
     End Sub
 
     ' Job 6: pressed hotkeys run their commands: a zoom command reaches the engine, Switch mode
@@ -61,13 +61,13 @@ Public Class EngineTests
     <Fact>
     Public Sub PressedHotkeysRunTheirCommands()
         Run(Setting(0, False, 203, Keys.D2 Or CtrlAlt, 902, Keys.D3 Or CtrlAlt, 901, Keys.S Or CtrlAlt), Sub(form)
-                                                                                                             Press("key", "ctrl+alt+2")
-                                                                                                             Press("key", "ctrl+alt+3")
-                                                                                                             Assert.Equal({"3 200", "5 1"}, Received())
-                                                                                                             Assert.False(form.Visible)
-                                                                                                             Press("key", "ctrl+alt+s")
-                                                                                                             Assert.True(form.Visible)
-                                                                                                         End Sub, withEngine:=True)
+            Press("key", "ctrl+alt+2")
+            Press("key", "ctrl+alt+3")
+            Assert.Equal({"3 200", "5 1"}, Received())
+            Assert.False(form.Visible)
+            Press("key", "ctrl+alt+s")
+            Assert.True(form.Visible)
+        End Sub, withEngine:=True)
     End Sub
 
     ' Jobs 6, 7, 9 and 12 in the started program: with no engine running, a hotkey starts it from
@@ -101,12 +101,12 @@ Public Class EngineTests
         Process.Start("chmod", "+x " & Path.Combine(Folder, "explorer.exe")).WaitForExit()
         Environment.SetEnvironmentVariable("PATH", Folder & ":" & Environment.GetEnvironmentVariable("PATH"))
         Run(Setting(0, False), Sub(form)
-                                   Click(form, "mnuItemSetting")
-                                   Member(Of TabControl)(form, "tabSetting").SelectedIndex = 2
-                                   Assert.Equal(Application.UserAppDataPath, Member(Of TextBox)(form, "txtSavePath").Text)
-                                   Click(form, "btnSavePathOpen")
-                                   Threading.Thread.Sleep(500)
-                                   Assert.Equal("/n," & Application.UserAppDataPath, File.ReadAllText(opened).Trim())
-                               End Sub)
+            Click(form, "mnuItemSetting")
+            Member(Of TabControl)(form, "tabSetting").SelectedIndex = 2
+            Assert.Equal(Application.UserAppDataPath, Member(Of TextBox)(form, "txtSavePath").Text)
+            Click(form, "btnSavePathOpen")
+            Threading.Thread.Sleep(500)
+            Assert.Equal("/n," & Application.UserAppDataPath, File.ReadAllText(opened).Trim())
+        End Sub)
     End Sub
 End Class

@@ -49,25 +49,25 @@ Module Program
     Public Sub Run(ByVal settings As String, ByVal test As Action(Of SettingForm), Optional ByVal withEngine As Boolean = False)
         Dim failure As Exception = Nothing
         Dim ui As New Thread(Sub()
-                                     Dim closer As New Windows.Forms.Timer With {.Interval = 50, .Enabled = True}
-                                     AddHandler closer.Tick, AddressOf CloseMessageBoxes
-                                     Messages.Clear()
-                                     File.Delete(EngineLog)
-                                     If settings Is Nothing Then File.Delete(SettingFile) Else File.WriteAllText(SettingFile, settings)
-                                     Dim engine As Process = If(withEngine, Process.Start(Path.Combine(Output, "CyvelioNPearZoom.exe")), Nothing)
-                                     Dim form As New SettingForm
-                                     Try
-                                         If withEngine Then Thread.Sleep(300)
-                                         form.Initialize()
-                                         test(form)
-                                     Catch ex As Exception
-                                         failure = ex
-                                     Finally
-                                         If Not form.IsDisposed Then Click(form, "mnuItemSetting") : form.Dispose()
-                                         If engine IsNot Nothing AndAlso Not engine.HasExited Then engine.Kill()
-                                         closer.Dispose()
-                                     End Try
-                                 End Sub)
+            Dim closer As New Windows.Forms.Timer With {.Interval = 50, .Enabled = True}
+            AddHandler closer.Tick, AddressOf CloseMessageBoxes
+            Messages.Clear()
+            File.Delete(EngineLog)
+            If settings Is Nothing Then File.Delete(SettingFile) Else File.WriteAllText(SettingFile, settings)
+            Dim engine As Process = If(withEngine, Process.Start(Path.Combine(Output, "CyvelioNPearZoom.exe")), Nothing)
+            Dim form As New SettingForm
+            Try
+                If withEngine Then Thread.Sleep(300)
+                form.Initialize()
+                test(form)
+            Catch ex As Exception
+                failure = ex
+            Finally
+                If Not form.IsDisposed Then Click(form, "mnuItemSetting") : form.Dispose()
+                If engine IsNot Nothing AndAlso Not engine.HasExited Then engine.Kill()
+                closer.Dispose()
+            End Try
+        End Sub)
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
         ui.Join()
