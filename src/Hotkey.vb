@@ -1,5 +1,3 @@
-Imports System.ComponentModel
-
 Namespace Global.Cyvelio.Windows.Forms
 
     ''' <summary>
@@ -16,7 +14,6 @@ Namespace Global.Cyvelio.Windows.Forms
             Me.Text = ShowText(Keys.None)
         End Sub
 
-        <DefaultValue(GetType(Keys), "None")> _
         Public Property Hotkey() As Keys
             Get
                 Return hotkeyValue
