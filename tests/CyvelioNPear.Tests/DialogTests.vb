@@ -7,10 +7,6 @@ Public Class DialogTests
     Private Const MOD_ALT As Integer = 1
     Private Const Duplicate As String = "This hotkey is already set on another command."
 
-    Private Shared Function SavedHotkey(ByVal id As Integer) As String
-        Return XDocument.Load(SettingFile).Descendants("command").First(Function(c) c.Element("id").Value = id.ToString).Element("hotkey").Value
-    End Function
-
     ' Job 3: a combination pressed in the Hotkey box and Set puts it on the selected command.
     <Fact>
     Public Sub PressedCombinationIsSetOnTheSelectedCommand()

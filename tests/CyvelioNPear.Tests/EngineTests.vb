@@ -51,7 +51,7 @@ Public Class EngineTests
             Dim tray As NotifyIcon = Member(Of NotifyIcon)(form, "niSmoozoom")
             Click(form, "mnuItemExit")
             Assert.False(tray.Visible)
-            Assert.Equal(CInt(Keys.F12).ToString, XDocument.Load(SettingFile).Descendants("command").First(Function(c) c.Element("id").Value = "203").Element("hotkey").Value)
+            Assert.Equal(CInt(Keys.F12).ToString, SavedHotkey(203))
             Assert.Equal({"9 0"}, Received())
         End Sub, withEngine:=True)
     End Sub

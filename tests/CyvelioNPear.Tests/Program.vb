@@ -31,6 +31,10 @@ Module Program
         Return Path.Combine(Application.UserAppDataPath, "UserSetting.xml")
     End Function
 
+    Public Function SavedHotkey(ByVal id As Integer) As String
+        Return Xml.Linq.XDocument.Load(SettingFile).Descendants("command").First(Function(c) c.Element("id").Value = id.ToString).Element("hotkey").Value
+    End Function
+
     ''' <summary>The settings file as WriteUserSetting lays it out; hotkeys are (id, Keys) pairs.</summary>
     Public Function Setting(ByVal mode As Integer, ByVal stretch As Boolean, ByVal ParamArray hotkeys() As Object) As String
         Dim commands As String = ""
