@@ -30,7 +30,7 @@ Public Class StartTests
             Dim menu As ContextMenuStrip = Member(Of ContextMenuStrip)(form, "menuSmoozoom")
             Assert.Equal({"Settings...", "", "Mode", "", "Zoom in", "Zoom out", "", "x10", "x8", "x6", "x5", "x4", "x3", "x2", "x1.5", "x1", "", "Exit"}, _
                          menu.Items.Cast(Of ToolStripItem).Select(Function(i) i.Text))
-            Assert.Equal(0, Process.GetProcessesByName("CyvelioNPearZoom.exe").Length + Process.GetProcessesByName("CyvelioNPearZoom").Length)
+            Assert.Empty(Process.GetProcessesByName("CyvelioNPearZoom"))
             Assert.False(form.Visible)
         End Sub)
     End Sub
