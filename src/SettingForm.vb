@@ -34,12 +34,12 @@ Partial Public Class SettingForm
     ''' by one, e.g. ZoomX1 = 201, ZoomX15 = 202, ZoomX10 = 211.
     ''' </summary>
     Private Enum CommandId
-        ExitRoutine = &H383
-        ZoomIn100 = &H65
+        ExitRoutine = 899
+        ZoomIn100 = 101
         ZoomIn050
         ZoomOut100
         ZoomOut050
-        ZoomX1 = &HC9
+        ZoomX1 = 201
         ZoomX15
         ZoomX2
         ZoomX3
@@ -50,9 +50,9 @@ Partial Public Class SettingForm
         ZoomX8
         ZoomX9
         ZoomX10
-        ModeNormal = &H12D
+        ModeNormal = 301
         ModePresentation
-        SwitchZoomX15 = &H192
+        SwitchZoomX15 = 402
         SwitchZoomX2
         SwitchZoomX3
         SwitchZoomX4
@@ -62,7 +62,7 @@ Partial Public Class SettingForm
         SwitchZoomX8
         SwitchZoomX9
         SwitchZoomX10
-        ShowSettingForm = &H385
+        ShowSettingForm = 901
         SwitchMode
         ExitApplication = 999
     End Enum
@@ -311,7 +311,7 @@ Partial Public Class SettingForm
 #Region "Private methods"
     Private Sub TranslateCommand(ByVal id As Integer)
         If Not Command.ContainsKey(id) Then Return
-        ' Ids below 900 are forwarded to the zoom process; ExitRoutine (&H383 = 899) falls on this
+        ' Ids below 900 are forwarded to the zoom process; ExitRoutine (899) falls on this
         ' side. ShowSettingForm (901), SwitchMode (902) and ExitApplication (999) are handled
         ' here.
         If id < 900 Then
