@@ -216,7 +216,7 @@ Partial Public Class SettingForm
         If Not PresentationModeEnabled() Then
             SelectedMode = Mode.Normal
             Dim hWnd As IntPtr = FindWindow(My.Resources.ZoomRoutineClassName, Nothing)
-            If hWnd <> IntPtr.Zero Then SendCommand(CInt(CommandId.ModeNormal))
+            If hWnd <> IntPtr.Zero Then SendCommand(CommandId.ModeNormal)
         End If
         SetModeMenu()
         UseStretchBlt = Me.chkUseStretch.Checked
@@ -256,47 +256,47 @@ Partial Public Class SettingForm
     End Sub
 
     Private Sub mnuItemZoomIn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItemZoomIn.Click
-        SendCommand(CInt(CommandId.ZoomIn100))
+        SendCommand(CommandId.ZoomIn100)
     End Sub
 
     Private Sub mnuItemZoomOut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItemZoomOut.Click
-        SendCommand(CInt(CommandId.ZoomOut100))
+        SendCommand(CommandId.ZoomOut100)
     End Sub
 
     Private Sub mnuItemX10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItemX10.Click
-        SendCommand(CInt(CommandId.ZoomX10))
+        SendCommand(CommandId.ZoomX10)
     End Sub
 
     Private Sub mnuItemX8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItemX8.Click
-        SendCommand(CInt(CommandId.ZoomX8))
+        SendCommand(CommandId.ZoomX8)
     End Sub
 
     Private Sub mnuItemX6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItemX6.Click
-        SendCommand(CInt(CommandId.ZoomX6))
+        SendCommand(CommandId.ZoomX6)
     End Sub
 
     Private Sub mnuItemX5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItemX5.Click
-        SendCommand(CInt(CommandId.ZoomX5))
+        SendCommand(CommandId.ZoomX5)
     End Sub
 
     Private Sub mnuItemX4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItemX4.Click
-        SendCommand(CInt(CommandId.ZoomX4))
+        SendCommand(CommandId.ZoomX4)
     End Sub
 
     Private Sub mnuItemX3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItemX3.Click
-        SendCommand(CInt(CommandId.ZoomX3))
+        SendCommand(CommandId.ZoomX3)
     End Sub
 
     Private Sub mnuItemX2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItemX2.Click
-        SendCommand(CInt(CommandId.ZoomX2))
+        SendCommand(CommandId.ZoomX2)
     End Sub
 
     Private Sub mnuItemX15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItemX15.Click
-        SendCommand(CInt(CommandId.ZoomX15))
+        SendCommand(CommandId.ZoomX15)
     End Sub
 
     Private Sub mnuItemX1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItemX1.Click
-        SendCommand(CInt(CommandId.ZoomX1))
+        SendCommand(CommandId.ZoomX1)
     End Sub
 
     Private Sub mnuItemNormalMode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItemNormalMode.Click
@@ -320,9 +320,9 @@ Partial Public Class SettingForm
         End If
 
         Select Case id
-            Case CInt(CommandId.ShowSettingForm)
+            Case CommandId.ShowSettingForm
                 ShowSettingForm()
-            Case CInt(CommandId.SwitchMode)
+            Case CommandId.SwitchMode
                 ' Toggles the mode; SwitchMode still falls back to Normal when
                 ' PresentationModeEnabled is False.
                 If SelectedMode = Mode.Normal Then
@@ -331,7 +331,7 @@ Partial Public Class SettingForm
                     SelectedMode = Mode.Normal
                 End If
                 SwitchMode(SelectedMode)
-            Case CInt(CommandId.ExitApplication)
+            Case CommandId.ExitApplication
                 ExitApplication()
         End Select
     End Sub
@@ -342,7 +342,7 @@ Partial Public Class SettingForm
         Dim hWnd As IntPtr = FindWindow(My.Resources.ZoomRoutineClassName, Nothing)
         ' FindWindow is checked first so SendCommand does not start the zoom process only to tell
         ' it to exit.
-        If hWnd <> IntPtr.Zero Then SendCommand(CInt(CommandId.ExitRoutine))
+        If hWnd <> IntPtr.Zero Then SendCommand(CommandId.ExitRoutine)
         Application.Exit()
     End Sub
 
@@ -359,7 +359,7 @@ Partial Public Class SettingForm
 
         For Each id As CommandId In commandsAtPresentationMode
             ' Keys.None is 0, so any assigned hotkey counts.
-            If CInt(Command.Item(CInt(id)).HotKey) > 0 Then
+            If Command.Item(id).HotKey > 0 Then
                 result = True : Exit For
             End If
         Next
@@ -390,9 +390,9 @@ Partial Public Class SettingForm
         If hWnd <> IntPtr.Zero Then
             Select Case SelectedMode
                 Case Mode.Normal
-                    SendCommand(CInt(CommandId.ModeNormal))
+                    SendCommand(CommandId.ModeNormal)
                 Case Mode.Presentation
-                    SendCommand(CInt(CommandId.ModePresentation))
+                    SendCommand(CommandId.ModePresentation)
             End Select
         End If
         SetModeMenu()
