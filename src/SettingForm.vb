@@ -188,7 +188,7 @@ Partial Public Class SettingForm
 
         ' Keys.None clears a binding and is allowed on any number of commands; other combinations
         ' must be unique.
-        If Not (hotKeyInput.Hotkey = Keys.None) Then
+        If hotKeyInput.Hotkey <> Keys.None Then
             For index As Integer = 0 To TemporaryCommand.Count - 1
                 If (TemporaryCommand.Values.Item(index).HotKey = hotKeyInput.Hotkey) AndAlso TemporaryCommand.Keys.Item(index) <> commandListView.Items(indices.Item(0)).Tag Then
                     MessageBox.Show(My.Resources.MessageDuplicateHotKey, My.Resources.ApplicationTitle, _
@@ -347,7 +347,6 @@ Partial Public Class SettingForm
     End Sub
 
     Private Function PresentationModeEnabled() As Boolean
-        Dim result As Boolean = False
         Dim commandsAtPresentationMode() As CommandId = New CommandId() _
             {CommandId.SwitchMode, _
              CommandId.ZoomOut050, CommandId.ZoomOut100, CommandId.ZoomX1, _
@@ -359,11 +358,9 @@ Partial Public Class SettingForm
 
         For Each id As CommandId In commandsAtPresentationMode
             ' Keys.None is 0, so any assigned hotkey counts.
-            If Command.Item(id).HotKey > 0 Then
-                result = True : Exit For
-            End If
+            If Command.Item(id).HotKey > 0 Then Return True
         Next
-        Return result
+        Return False
     End Function
 
     Private Sub SetModeMenu()
@@ -515,8 +512,7 @@ Partial Public Class SettingForm
     End Sub
 
     Private Sub ShowSettingForm()
-        Dim id As Integer
-        For Each id In Command.Keys
+        For Each id As Integer In Command.Keys
             ' While the dialog is open no hotkey is registered, so combinations pressed in
             ' hotKeyInput reach the control instead of firing commands. btnOK_Click and
             ' btnCancel_Click register them again.
