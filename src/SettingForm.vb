@@ -128,7 +128,7 @@ Partial Public Class SettingForm
             Me.ForVistaGroup.Enabled = False
             IsEarlierWindows = True
         End If
-        ' Must be set before ShowSettingForm below, because RestCommandListView uses it to hide
+        ' Must be set before ShowSettingForm below, because ResetCommandListView uses it to hide
         ' commands marked invisible.
         EnabledAllCommand = My.Application.CommandLineArgs.Contains("showallcommand")
         ' With no settings file yet, the dialog opens so hotkeys can be assigned.
@@ -147,7 +147,7 @@ Partial Public Class SettingForm
     End Sub
 #End Region
 
-#Region "hotKeyInput Event Hundlers"
+#Region "Form and commandListView Event Handlers"
     Private Sub SettingForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closing by the user behaves like Cancel and keeps the form alive, since it owns the tray
         ' icon and the hotkey window. Other close reasons hide the tray icon so it does not
@@ -200,7 +200,7 @@ Partial Public Class SettingForm
         Dim hotKeyText As String = GetHotKeyText(hotKeyInput.Hotkey)
         commandListView.Items(indices.Item(0)).SubItems(1).Text = hotKeyText
 
-        ' Tag holds the command id set in RestCommandListView; Remove then Add writes the changed
+        ' Tag holds the command id set in ResetCommandListView; Remove then Add writes the changed
         ' copy back.
         Dim info As CommandInfo = TemporaryCommand.Item(commandListView.Items(indices.Item(0)).Tag)
         info.HotKey = hotKeyInput.Hotkey
@@ -231,13 +231,13 @@ Partial Public Class SettingForm
     End Sub
 #End Region
 
-#Region "niSmoozoom(NotifyIcon) Event Hundlers"
+#Region "niSmoozoom(NotifyIcon) Event Handlers"
     Private Sub niSmoozoom_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles niSmoozoom.MouseDoubleClick
         ShowSettingForm()
     End Sub
 #End Region
 
-#Region "ContextMenuStrip(menuSmoozoom) Event Hundlers"
+#Region "ContextMenuStrip(menuSmoozoom) Event Handlers"
     Private Sub btnSavePathOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSavePathOpen.Click
         Try
             ' "/n," opens a new Explorer window; the quotes keep paths with spaces intact.
@@ -429,7 +429,7 @@ Partial Public Class SettingForm
             RetrySendMessage(Command.Item(id).Param1, Command.Item(id).Param2)
     End Sub
 
-    Private Sub RestCommandListView()
+    Private Sub ResetCommandListView()
         commandListView.Items.Clear()
         For Each c As CommandInfo In Command.Values
             ' Hidden commands are listed only when started with the "showallcommand" argument.
@@ -518,7 +518,7 @@ Partial Public Class SettingForm
             ' btnCancel_Click register them again.
             UnregisterHotKey(Me.Handle, id)
         Next
-        RestCommandListView()
+        ResetCommandListView()
         Me.Show()
         Me.WindowState = FormWindowState.Normal
         Me.Activate()
@@ -527,19 +527,19 @@ Partial Public Class SettingForm
     Private Function RegisterHotKeys() As Boolean
         For Each c As CommandInfo In Command.Values
             If c.HotKey <> Keys.None Then
-                Dim keyId As Integer = 0
+                Dim modifiers As Integer = 0
                 ' Keys modifier flags become MOD_* flags and the low byte is the virtual-key code,
                 ' e.g. Control + Shift + Z gives fsModifiers 6 and vk &H5A.
                 If (c.HotKey And Keys.Alt) <> 0 Then
-                    keyId = keyId Or MOD_ALT
+                    modifiers = modifiers Or MOD_ALT
                 End If
                 If (c.HotKey And Keys.Control) <> 0 Then
-                    keyId = keyId Or MOD_CONTROL
+                    modifiers = modifiers Or MOD_CONTROL
                 End If
                 If (c.HotKey And Keys.Shift) <> 0 Then
-                    keyId = keyId Or MOD_SHIFT
+                    modifiers = modifiers Or MOD_SHIFT
                 End If
-                Dim ret As Integer = RegisterHotKey(Me.Handle, c.Id, keyId, CInt(c.HotKey) And &HFF)
+                Dim ret As Integer = RegisterHotKey(Me.Handle, c.Id, modifiers, CInt(c.HotKey) And &HFF)
                 If ret = 0 Then
                     MessageBox.Show(My.Resources.MessageFailedHotKeyRegistration & ControlChars.NewLine & _
                                     lblCommand.Text & " " & c.Description, My.Resources.ApplicationTitle, _
