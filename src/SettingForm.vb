@@ -653,8 +653,8 @@ Partial Public Class SettingForm
         CopyList(Command, TemporaryCommand)
     End Sub
 
-    Private Shared Sub CopyList(ByRef src As Generic.SortedList(Of Integer, CommandInfo), _
-                                ByRef dst As Generic.SortedList(Of Integer, CommandInfo))
+    Private Shared Sub CopyList(ByVal src As Generic.SortedList(Of Integer, CommandInfo), _
+                                ByVal dst As Generic.SortedList(Of Integer, CommandInfo))
         dst.Clear()
         ' Structures are copied by value, so later edits to one list do not affect the other.
         For Each cmd As CommandInfo In src.Values
