@@ -7,7 +7,7 @@ Public Class DialogTests
     Private Const MOD_ALT As Integer = 1
     Private Const Duplicate As String = "This hotkey is already set on another command."
 
-    ' Job 3: a combination pressed in the Hotkey box and Set puts it on the selected command.
+    ' A combination pressed in the Hotkey box and Set puts it on the selected command.
     <Fact>
     Public Sub PressedCombinationIsSetOnTheSelectedCommand()
         Run(Nothing, Sub(form)
@@ -50,7 +50,7 @@ Public Class DialogTests
         End Sub)
     End Sub
 
-    ' Job 4: OK registers the hotkeys, writes every command and the stretch option (job 12), hides.
+    ' OK registers the hotkeys, writes every command and the stretch option, hides.
     <Fact>
     Public Sub OkRegistersWritesAndHides()
         Run(Nothing, Sub(form)
@@ -81,8 +81,8 @@ Public Class DialogTests
         End Sub, withEngine:=True)
     End Sub
 
-    ' Job 4: Cancel (which Esc clicks) and closing the window drop the edits and register the active hotkeys;
-    ' job 10: while the dialog is open, from the menu or the tray, no hotkey is registered.
+    ' Cancel (which Esc clicks) and closing the window drop the edits and register the active hotkeys;
+    ' while the dialog is open, from the menu or the tray, no hotkey is registered.
     <Fact>
     Public Sub CancelAndCloseDropTheEdits()
         Run(Setting(0, False, 203, Keys.F9), Sub(form)
@@ -106,7 +106,7 @@ Public Class DialogTests
         End Sub)
     End Sub
 
-    ' Job 5: what OK and the mode wrote is restored by the next start, with the dialog closed.
+    ' What OK and the mode wrote is restored by the next start, with the dialog closed.
     <Fact>
     Public Sub NextStartRestoresHotkeysModeAndStretch()
         Run(Nothing, Sub(form)
@@ -126,7 +126,7 @@ Public Class DialogTests
         End Sub)
     End Sub
 
-    ' Job 5: an unreadable settings file gives the warning and the embedded commands stay.
+    ' An unreadable settings file gives the warning and the embedded commands stay.
     <Fact>
     Public Sub UnreadableSettingsWarnAndTheCommandsStay()
         Run("not a settings file", Sub(form)

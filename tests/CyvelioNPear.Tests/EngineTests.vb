@@ -5,7 +5,7 @@ Imports Cyvelio.NPear
 Public Class EngineTests
     Private Const CtrlAlt As Keys = Keys.Control Or Keys.Alt
 
-    ' Job 7: the tray menu's zoom items send their command's param1 and param2 to the engine.
+    ' The tray menu's zoom items send their command's param1 and param2 to the engine.
     <Fact>
     Public Sub MenuZoomItemsReachTheRunningEngine()
         Run(Setting(0, False), Sub(form)
@@ -16,7 +16,7 @@ Public Class EngineTests
         End Sub, withEngine:=True)
     End Sub
 
-    ' Job 8: Presentation is enabled by a SwitchZoom hotkey; the selected mode carries the icon and
+    ' Presentation is enabled by a SwitchZoom hotkey; the selected mode carries the icon and
     ' a running engine is told it.
     <Fact>
     Public Sub ModeItemsSelectTheModeAndTellTheEngine()
@@ -43,7 +43,7 @@ Public Class EngineTests
         End Sub)
     End Sub
 
-    ' Job 9: Exit saves the settings, removes the tray icon and ends the running engine.
+    ' Exit saves the settings, removes the tray icon and ends the running engine.
     <Fact>
     Public Sub ExitSavesRemovesTheIconAndEndsTheEngine()
         Run(Setting(0, False, 203, Keys.F12), Sub(form)
@@ -56,7 +56,7 @@ Public Class EngineTests
         End Sub, withEngine:=True)
     End Sub
 
-    ' Job 6: pressed hotkeys run their commands: a zoom command reaches the engine, Switch mode
+    ' Pressed hotkeys run their commands: a zoom command reaches the engine, Switch mode
     ' toggles the mode, Show settings opens the dialog.
     <Fact>
     Public Sub PressedHotkeysRunTheirCommands()
@@ -70,7 +70,7 @@ Public Class EngineTests
         End Sub, withEngine:=True)
     End Sub
 
-    ' Jobs 6, 7, 9 and 12 in the started program: with no engine running, a hotkey starts it from
+    ' In the started program, with no engine running, a hotkey starts it from
     ' the program's folder with xpmode, sends the mode, then the command; a combination the program
     ' holds fails to register elsewhere; the Exit hotkey ends the engine and the program.
     <Fact>
@@ -93,7 +93,7 @@ Public Class EngineTests
         Assert.Equal({"5 0", "3 200", "9 0"}, Received())
     End Sub
 
-    ' Job 13: Open on the Save path tab opens the user data folder in the file manager.
+    ' Open on the Save path tab opens the user data folder in the file manager.
     <Fact>
     Public Sub OpenShowsTheUserDataFolder()
         Dim opened As String = Path.Combine(Folder, "opened")

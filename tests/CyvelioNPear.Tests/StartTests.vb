@@ -8,7 +8,7 @@ Public Class StartTests
         Return Member(Of ListView)(form, "commandListView").Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "|" & i.SubItems(1).Text).ToList()
     End Function
 
-    ' Job 1: a second start of the program ends at once and the first keeps running.
+    ' A second start of the program ends at once and the first keeps running.
     <Fact>
     Public Sub SecondStartEndsAtOnceAndTheFirstKeepsRunning()
         Dim program As String = Path.Combine(Output, "CyvelioNPear.exe")
@@ -22,7 +22,7 @@ Public Class StartTests
         End Using
     End Sub
 
-    ' Job 1: the tray icon shows with its menu; the zoom engine is not started.
+    ' The tray icon shows with its menu; the zoom engine is not started.
     <Fact>
     Public Sub TrayIconShowsWithItsMenuAndNoEngine()
         Run(Setting(0, False), Sub(form)
@@ -35,7 +35,7 @@ Public Class StartTests
         End Sub)
     End Sub
 
-    ' Job 2: with no settings file the dialog opens and lists every visible command with "None".
+    ' With no settings file the dialog opens and lists every visible command with "None".
     <Fact>
     Public Sub FirstRunOpensTheDialogListingTheVisibleCommands()
         Run(Nothing, Sub(form)
@@ -50,7 +50,7 @@ Public Class StartTests
         End Sub)
     End Sub
 
-    ' Job 11: with showallcommand the hidden commands are listed too.
+    ' With showallcommand the hidden commands are listed too.
     <Fact>
     Public Sub ShowAllCommandListsTheHiddenCommands()
         Run(Setting(0, False), Sub(form)
